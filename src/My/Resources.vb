@@ -1,0 +1,31 @@
+Namespace My.Resources
+
+    ''' <summary>
+    ''' Typed access to the program's images, kept in My\Resources.resx.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleName()> _
+    Friend Module Resources
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If resourceMan Is Nothing Then
+                    resourceMan = New Global.System.Resources.ResourceManager("RenamingTool.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property background1() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("background1"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property background2() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("background2"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace

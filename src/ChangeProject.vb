@@ -487,6 +487,7 @@ Public Class ChangeProject
         myQueryString = "Update[dbo].[tbl_BuildDefinition]" & _
             "set [ProcessParameters] = REPLACE([ProcessParameters],'$/" & projectName & "/','$/" & txtProjectNewName.Text & "/')" & _
                 "where [ProcessParameters] like '%$/" & projectName & "/%'"
+        updateRow(myConnectionString, myQueryString)
         Description()
     End Sub
 

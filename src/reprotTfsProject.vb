@@ -96,12 +96,14 @@ Public Class reprotTfsProject
                 Dim Rrow As DataRow = Report.NewRow()
                 Rrow.Item("Report_Type") = LocRM.GetString("reportProject") + projectName
                 Report.Rows.Add(Rrow)
-                ' All projects are visited, but only the one whose name matches is listed.
+                ' The loop stops at the project whose name matches, so project stays the listed one
+                ' for the permissions looked up on selection.
                 For Each tp In tps
                     project = tp
                     If project.Name = projectName Then
                         appGroups = sec.ListApplicationGroups(project.ArtifactUri.AbsoluteUri, ReadIdentityOptions.ExtendedProperties)
                         ListV()
+                        Exit For
                     End If
                 Next
             ElseIf selection = "Collection" Then

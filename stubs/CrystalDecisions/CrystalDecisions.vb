@@ -58,7 +58,6 @@ Namespace CrystalDecisions.Windows.Forms
         Inherits Global.System.Windows.Forms.ListBox
         Private source As Object
         Public Property ActiveViewIndex As Integer
-        Public ReadOnly Property ZoomLevel As Integer = 100
 
         Public Property ReportSource As Object
             Get
@@ -70,8 +69,8 @@ Namespace CrystalDecisions.Windows.Forms
             End Set
         End Property
 
+        ''' <summary>The list has one size, so the zoom level is not applied.</summary>
         Public Sub Zoom(ByVal zoomLevel As Integer)
-            _ZoomLevel = zoomLevel
         End Sub
 
         Public Overrides Sub Refresh()

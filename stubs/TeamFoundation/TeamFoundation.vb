@@ -146,13 +146,11 @@ Namespace Microsoft.TeamFoundation.Framework.Client
     End Class
 
     Public Class TeamFoundationIdentity
-        Public ReadOnly Property Descriptor As IdentityDescriptor
         Public ReadOnly Property DisplayName As String
         Public ReadOnly Property IsContainer As Boolean
         Public ReadOnly Property Members As IdentityDescriptor()
 
         Friend Sub New(ByVal record As String())
-            Descriptor = New IdentityDescriptor(record(0))
             DisplayName = record(1)
             IsContainer = record(2) = "1"
             Members = record(3).Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(id) New IdentityDescriptor(id)).ToArray()

@@ -4,7 +4,8 @@
 '   [dbo] so the program's bracketed T-SQL runs as written;
 ' - the application tier: HTTP on localhost:8080 under /tfs, read by stubs/TeamFoundation, answering
 '   from the same files in its own plain format (one record a line, escaped fields separated by tabs).
-' A fresh data folder is made from seeds/<catalog>.sql when none exists.
+' A fresh data folder is made from seeds/<catalog>.sql when none exists; each collection's catalog
+' (seeds/collections) starts from seeds/collection-schema.sql.
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -19,10 +20,13 @@ Module Program
         dataFolder = If(args.Length > 1, args(1), "data")
         If Not Directory.Exists(dataFolder) Then
             Directory.CreateDirectory(dataFolder)
-            For Each seed In Directory.GetFiles(Path.Combine(AppContext.BaseDirectory, "seeds"), "*.sql")
+            Dim seeds As String = Path.Combine(AppContext.BaseDirectory, "seeds")
+            For Each seed In Directory.GetFiles(seeds, "*.sql", SearchOption.AllDirectories).Where(Function(file) Path.GetFileName(file) <> "collection-schema.sql")
+                Dim script As String = File.ReadAllText(seed)
+                If Path.GetFileName(Path.GetDirectoryName(seed)) = "collections" Then script = File.ReadAllText(Path.Combine(seeds, "collection-schema.sql")) & script
                 Using conn As New SqliteConnection("Data Source=" & Path.Combine(dataFolder, Path.GetFileNameWithoutExtension(seed) & ".db"))
                     conn.Open()
-                    Using cmd As New SqliteCommand(File.ReadAllText(seed), conn)
+                    Using cmd As New SqliteCommand(script, conn)
                         cmd.ExecuteNonQuery()
                     End Using
                 End Using

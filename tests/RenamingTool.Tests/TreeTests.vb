@@ -83,11 +83,11 @@ Public Class TreeTests
         Run(Sub()
                 CheckLocalhost()
                 Dim dialog = Rename("DefaultCollection", "Alpha", "")
-                dialog.txtProjectNewName.Text = "Al#pha"
-                dialog.btnSave.PerformClick()
-                dialog.txtProjectNewName.Text = "Delta"
-                dialog.btnSave.PerformClick()
-                Assert.Equal({Text("Error_NoNewName"), Text("Error_RenamingProject"), Text("Error_RenamingProject")}, Messages)
+                For Each refused In {"Al#pha", "Delta", "localhost", "_Alpha", "Alpha.", "con"}
+                    dialog.txtProjectNewName.Text = refused
+                    dialog.btnSave.PerformClick()
+                Next
+                Assert.Equal({Text("Error_NoNewName")}.Concat(Enumerable.Repeat(Text("Error_RenamingProject"), 6)), Messages)
                 Assert.False(dialog.IsDisposed)
                 Assert.Equal(1, Scalar("Tfs_Configuration", "SELECT count(*) FROM [dbo].[tbl_CatalogResource] WHERE [DisplayName] = 'Alpha'"))
             End Sub)

@@ -2,7 +2,6 @@
 ' registry here): only the types and members RenamingTool uses. A renderer stand-in: SetDataSource keeps
 ' the DataSet, and the viewer lists the Report_Info heading, then DataTable1's rows by Group.
 Imports System.ComponentModel
-Imports System.Data
 Imports CrystalDecisions.CrystalReports.Engine
 
 Namespace CrystalDecisions.Shared

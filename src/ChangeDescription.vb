@@ -24,8 +24,12 @@ Public Class ChangeDescription
     ''' description.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        'Calls the function to change the description
-        changeDescription()
+        'Calls the function to change the description, and shows why it failed
+        Try
+            changeDescription()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Alert Notice", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        End Try
         'Update the Treeview with new Project Name
         MainPage.FillTreeView(serverName)
         'Makes the Main page active and closes the window
@@ -74,25 +78,29 @@ Public Class ChangeDescription
     Public Sub updateRow(ByVal myConnectionString As String, ByVal myQueryString As String)
         ' The myConnectionString is the connection path to the database.
         ' The myQueryString is the SQL command that will modify the data.
-        Dim myAccessConnection As New SqlConnection(myConnectionString)
-        Dim myAccessCommand As New SqlCommand(myQueryString)
+        Using myAccessConnection As New SqlConnection(myConnectionString)
+            Using myAccessCommand As New SqlCommand(myQueryString)
 
-        myAccessCommand.Connection = myAccessConnection
-        myAccessConnection.Open()
-        myAccessCommand.ExecuteNonQuery()
-        myAccessCommand.Connection.Close()
+                myAccessCommand.Connection = myAccessConnection
+                myAccessConnection.Open()
+                myAccessCommand.ExecuteNonQuery()
+                myAccessCommand.Connection.Close()
+            End Using
+        End Using
     End Sub
 
     Private Sub updateRow(ByVal myConnectionString As String, ByVal myQueryString As String, ByVal ParamArray myParameters As SqlParameter())
         ' The myParameters are the values bound to the SQL command.
-        Dim myAccessConnection As New SqlConnection(myConnectionString)
-        Dim myAccessCommand As New SqlCommand(myQueryString)
+        Using myAccessConnection As New SqlConnection(myConnectionString)
+            Using myAccessCommand As New SqlCommand(myQueryString)
 
-        myAccessCommand.Parameters.AddRange(myParameters)
-        myAccessCommand.Connection = myAccessConnection
-        myAccessConnection.Open()
-        myAccessCommand.ExecuteNonQuery()
-        myAccessCommand.Connection.Close()
+                myAccessCommand.Parameters.AddRange(myParameters)
+                myAccessCommand.Connection = myAccessConnection
+                myAccessConnection.Open()
+                myAccessCommand.ExecuteNonQuery()
+                myAccessCommand.Connection.Close()
+            End Using
+        End Using
     End Sub
 
 #End Region

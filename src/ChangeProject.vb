@@ -62,7 +62,7 @@ Public Class ChangeProject
                 checkBoo = True
             End If
             serverParts = ServerData.Split("\")
-            If txtProjectNewName.Text.ToUpper = serverParts(0).ToUpper Or txtProjectNewName.Text.ToUpper = serverParts(1).ToUpper Or txtProjectNewName.Text.ToUpper = ServerData.ToUpper Then
+            If txtProjectNewName.Text.ToUpper = serverParts(0).ToUpper Or txtProjectNewName.Text.ToUpper = serverParts(serverParts.Length - 1).ToUpper Or txtProjectNewName.Text.ToUpper = ServerData.ToUpper Then
                 checkBoo = True
             End If
 
@@ -153,11 +153,16 @@ Public Class ChangeProject
         If authorization() = True Then
             projectPathName = wordReplace(projectName)
             NewprojectPathName = wordReplace(txtProjectNewName.Text)
-            If version = "2010" Then
-                sqlcode2010()
-            ElseIf version = "2012" Then
-                sqlcode2012()
-            End If
+            ' A failed update is shown, and the refreshed tree shows what was changed before it.
+            Try
+                If version = "2010" Then
+                    sqlcode2010()
+                ElseIf version = "2012" Then
+                    sqlcode2012()
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Alert Notice", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            End Try
             MainPage.FillTreeView(serverName)
             MainPage.Enabled = True
             MainPage.Focus()
@@ -462,7 +467,7 @@ Public Class ChangeProject
         updateRow(myConnectionString, myQueryString)
         myQueryString = "Update[dbo].[Constants]" & _
             "set DisplayPart = '*Builds - " & txtProjectNewName.Text & "'" & _
-                "where DisplayPart = '*Builds -" & projectName & "'"
+                "where DisplayPart = '*Builds - " & projectName & "'"
         updateRow(myConnectionString, myQueryString)
         myQueryString = "Update[dbo].[BuildUri]" & _
             "set [Project] = '" & txtProjectNewName.Text & "'" & _
@@ -634,12 +639,14 @@ Public Class ChangeProject
 #End Region
 
     Public Sub updateRow(ByVal myConnectionString As String, myQueryString As String)
-        Dim myConnection As New SqlClient.SqlConnection(myConnectionString)
-        Dim mySqlCommand As New SqlClient.SqlCommand(myQueryString)
-        mySqlCommand.Connection = myConnection
-        myConnection.Open()
-        mySqlCommand.ExecuteNonQuery()
-        mySqlCommand.Connection.Close()
+        Using myConnection As New SqlClient.SqlConnection(myConnectionString)
+            Using mySqlCommand As New SqlClient.SqlCommand(myQueryString)
+                mySqlCommand.Connection = myConnection
+                myConnection.Open()
+                mySqlCommand.ExecuteNonQuery()
+                mySqlCommand.Connection.Close()
+            End Using
+        End Using
     End Sub
 
     Private Sub Description()

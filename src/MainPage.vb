@@ -108,13 +108,14 @@ Public Class MainPage
 
             Dim strSQL As String = "Select * from [dbo].[tbl_CatalogResource]"
 
-            Dim conn As New SqlConnection(tfsUri_database)
-            Dim cmd As New SqlCommand(strSQL)
-            cmd.Connection = conn
-            conn.Open()
-            ' The query only proves the catalog table can be read; its rows are never used.
-            cmd.ExecuteReader()
-            cmd.Connection.Close()
+            Using conn As New SqlConnection(tfsUri_database)
+                Dim cmd As New SqlCommand(strSQL)
+                cmd.Connection = conn
+                conn.Open()
+                ' The query only proves the catalog table can be read; its rows are never used.
+                cmd.ExecuteReader()
+                cmd.Connection.Close()
+            End Using
 
             serverBool2 = True
         Catch ex As Exception
@@ -413,12 +414,17 @@ Public Class MainPage
         ' The file name has no folder, so it is looked up in the current working directory.
         objReader = My.Computer.FileSystem.OpenTextFileReader("servers.txt")
 
-        Do While objReader.EndOfStream <> True
-            chaine = objReader.ReadLine
-            extractString(chaine)
-            chargeIt()
-        Loop
-        objReader.Close()
+        Using objReader
+            Do While objReader.EndOfStream <> True
+                chaine = objReader.ReadLine
+                ' A line with no bar, such as an empty one, names no server and is skipped.
+                If InStr(chaine, "|") <> 0 Then
+                    extractString(chaine)
+                    chargeIt()
+                End If
+            Loop
+            objReader.Close()
+        End Using
         ' The combo is filled only after every line is read, so each server appears once, in key
         ' order.
         fillcmbServer()

@@ -74,6 +74,7 @@ Public Class ServerRepTfsProjects
 
             ' A failure here skips only this collection; the loop continues with the next one.
             Try
+                teamProjectCollectionGroup = collectionNode.Resource.DisplayName
                 Dim tpcId As New Guid(collectionNode.Resource.Properties("InstanceID"))
                 Dim teamProjectCollection As New TfsTeamProjectCollection(tfsUri)
                 teamProjectCollection = configurationServer.GetTeamProjectCollection(tpcId)
@@ -185,14 +186,16 @@ Public Class ServerRepTfsProjects
         Dim ConnectionString As String = "Data Source=" + ServerData + ";Initial Catalog=Tfs_" + splitingLast(UserPermissions.Item(ListView1.SelectedIndices.Item(0)).Collection) + ";Integrated Security=True"
         Dim result As String
         cnct = New SqlClient.SqlConnection(ConnectionString)
-        cmd = New SqlClient.SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
-        cmd.Parameters.AddWithValue("@DisplayPart", If(_name, String.Empty))
-        cmd.Connection = cnct
-        cnct.Open()
-        ' Convert.ToString turns a missing row into an empty string, so an unknown display name
-        ' yields "" rather than Nothing.
-        result = Convert.ToString(cmd.ExecuteScalar())
-        cmd.Connection.Close()
+        Using cnct
+            cmd = New SqlClient.SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
+            cmd.Parameters.AddWithValue("@DisplayPart", If(_name, String.Empty))
+            cmd.Connection = cnct
+            cnct.Open()
+            ' Convert.ToString turns a missing row into an empty string, so an unknown display name
+            ' yields "" rather than Nothing.
+            result = Convert.ToString(cmd.ExecuteScalar())
+            cmd.Connection.Close()
+        End Using
         Return result
     End Function
     Private Sub ListView1_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ListViewItemSelectionChangedEventArgs) Handles ListView1.ItemSelectionChanged

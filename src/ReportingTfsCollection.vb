@@ -99,7 +99,7 @@ Public Class ReportingTfsCollection
                 TreeView1.Nodes(count).Nodes.Add(member.DisplayName.ToString)
                 TreeView1.Nodes(count).Nodes(count2).Text = member.DisplayName.ToString
 
-                Dim newGroups As TeamFoundationIdentity() = sec.ReadIdentities(member.Members, _
+                Dim newGroups As TeamFoundationIdentity() = sec.ReadIdentities(member.MemberOf, _
                     MembershipQuery.Expanded, ReadIdentityOptions.ExtendedProperties)
 
                 ' Same per-parent reset, one level deeper.

@@ -125,6 +125,8 @@ Public Class addForm
 
             fillListBox()
             writeText()
+        Else
+            MessageBox.Show(LocRM.GetString("Error_FillOutServer"), "Alert Notice", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
         End If
 
     End Sub

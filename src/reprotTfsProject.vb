@@ -150,6 +150,7 @@ Public Class reprotTfsProject
                 row.Item("Name") = member.DisplayName
                 it.Text = member.DisplayName
                 it.Group = LV
+                it.Tag = project
                 ' Image 0 is the group icon and image 1 the group-user icon, per the ImageList
                 ' keys.
                 it.ImageIndex = 0
@@ -179,6 +180,7 @@ Public Class reprotTfsProject
                         iu.Text = " -    " + nodeGM.DisplayName
                         iu.BackColor = System.Drawing.Color.AliceBlue
                         iu.Group = LV
+                        iu.Tag = project
                         iu.SubItems.Add("Group User")
                         iu.ImageIndex = 1
                         ListView1.Items.Add(iu)
@@ -201,26 +203,32 @@ Public Class reprotTfsProject
         ' The database is named after the collection: collection "DefaultCollection" gives catalog
         ' "Tfs_DefaultCollection", opened with the current Windows account.
         Dim strConnString As String = "Data Source=" + ServerData + ";Initial Catalog=Tfs_" + ProjectCollection + ";Integrated Security=True"
-        Dim sqlconn As New SqlConnection(strConnString)
-        Dim sqlcomm As New SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
-        ' A Nothing value would leave the parameter unsupplied, so an empty string is sent
-        ' instead; it simply matches no row.
-        sqlcomm.Parameters.AddWithValue("@DisplayPart", If(umame, String.Empty))
-        sqlcomm.Connection = sqlconn
-        sqlconn.Open()
-        ' When no row matches, the scalar is Nothing and Convert.ToString turns it into an empty
-        ' string, which is then passed on as the account name.
-        Dim nameQ As String = Convert.ToString(sqlcomm.ExecuteScalar())
-        sqlcomm.Connection.Close()
-        Return nameQ
+        Using sqlconn As New SqlConnection(strConnString)
+            Dim sqlcomm As New SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
+            ' A Nothing value would leave the parameter unsupplied, so an empty string is sent
+            ' instead; it simply matches no row.
+            sqlcomm.Parameters.AddWithValue("@DisplayPart", If(umame, String.Empty))
+            sqlcomm.Connection = sqlconn
+            sqlconn.Open()
+            ' When no row matches, the scalar is Nothing and Convert.ToString turns it into an empty
+            ' string, which is then passed on as the account name.
+            Dim nameQ As String = Convert.ToString(sqlcomm.ExecuteScalar())
+            sqlcomm.Connection.Close()
+            Return nameQ
+        End Using
     End Function
 
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
 
         Dim list As ItemSecurity()
-        ' Any exception here is swallowed, so the permission list keeps its earlier contents.
+        ' The permission list is cleared first, so a failed lookup shows its error and no one
+        ' else's permissions.
         Try
             If ListView1.SelectedItems.Count <> 0 Then
+                ListBox1.Items.Clear()
+                ' Each item keeps the project it was listed under, so a collection report reads
+                ' the member's permissions on that project.
+                project = ListView1.SelectedItems(0).Tag
                 Dim name As String = ListView1.SelectedItems(0).Text
                 ' SubItems(1) is the Type column, and "Group User" must match the text given to
                 ' nested members.
@@ -236,14 +244,13 @@ Public Class reprotTfsProject
 
                 Dim permissions As String() = vcs.GetEffectivePermissions(uname, project.ServerItem)
                 list = vcs.GetPermissions(New String() {project.ServerItem}, RecursionType.Full)
-                ListBox1.Items.Clear()
                 For Each per As String In permissions
                     ListBox1.Items.Add(per.ToString)
 
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 

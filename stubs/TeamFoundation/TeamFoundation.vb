@@ -149,11 +149,13 @@ Namespace Microsoft.TeamFoundation.Framework.Client
         Public ReadOnly Property DisplayName As String
         Public ReadOnly Property IsContainer As Boolean
         Public ReadOnly Property Members As IdentityDescriptor()
+        Public ReadOnly Property MemberOf As IdentityDescriptor()
 
         Friend Sub New(ByVal record As String())
             DisplayName = record(1)
             IsContainer = record(2) = "1"
             Members = record(3).Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(id) New IdentityDescriptor(id)).ToArray()
+            MemberOf = record(4).Split({","c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(id) New IdentityDescriptor(id)).ToArray()
         End Sub
     End Class
 

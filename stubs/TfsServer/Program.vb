@@ -142,23 +142,30 @@ Module Program
         Return Nothing
     End Function
 
-    ''' <summary>id, display name, group flag and members: direct ones, all nested ones (Expanded) or none.</summary>
+    ''' <summary>id, display name, group flag, members and the groups it is a member of: direct ones, all nested ones (Expanded) or none.</summary>
     Function Identity(db As SqliteConnection, id As String, membership As String) As String()
         Dim found = Query(db, "SELECT ObjectId, DisplayName, fGroup FROM [dbo].[ADObjects] WHERE ObjectId = @p0", id)
         If found.Count = 0 Then Return Nothing
-        Dim members As New List(Of String)
+        Dim members = Related(db, "SELECT MemberId FROM [dbo].[tbl_GroupMembership] WHERE GroupId = @p0", id, membership)
+        Dim memberOf = Related(db, "SELECT GroupId FROM [dbo].[tbl_GroupMembership] WHERE MemberId = @p0", id, membership)
+        Return {found(0)(0), found(0)(1), found(0)(2), String.Join(",", members), String.Join(",", memberOf)}
+    End Function
+
+    ''' <summary>The ids that sql gives for id, then, when Expanded, for each id found in turn.</summary>
+    Function Related(db As SqliteConnection, sql As String, id As String, membership As String) As List(Of String)
+        Dim ids As New List(Of String)
         If membership = "Direct" OrElse membership = "Expanded" Then
             Dim pending As New Queue(Of String)({id})
             While pending.Count > 0
-                For Each member In Query(db, "SELECT MemberId FROM [dbo].[tbl_GroupMembership] WHERE GroupId = @p0", pending.Dequeue())
-                    If Not members.Contains(member(0)) Then
-                        members.Add(member(0))
-                        If membership = "Expanded" Then pending.Enqueue(member(0))
+                For Each other In Query(db, sql, pending.Dequeue())
+                    If Not ids.Contains(other(0)) Then
+                        ids.Add(other(0))
+                        If membership = "Expanded" Then pending.Enqueue(other(0))
                     End If
                 Next
             End While
         End If
-        Return {found(0)(0), found(0)(1), found(0)(2), String.Join(",", members)}
+        Return ids
     End Function
 
     ''' <summary>

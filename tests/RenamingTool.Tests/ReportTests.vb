@@ -24,6 +24,9 @@ Public Class ReportTests
                 Assert.Equal(listed.Length, report.ListView1.Items.Count)
                 Assert.Equal({"Read", "PendChange", "Checkin", "Label", "Merge"}, Permissions(report.ListView1, report.ListBox1, "[Alpha]\Contributors", " -    Carol Roy"))
                 Assert.Equal({"Read", "PendChange", "Checkin", "Label", "Lock", "Merge"}, Permissions(report.ListView1, report.ListBox1, "[Alpha]\Contributors", "Bob Tremblay"))
+                DataTierDown(report)
+                Assert.Empty(Permissions(report.ListView1, report.ListBox1, "[Alpha]\Readers", "Dave Smith"))
+                Assert.Single(Messages)
             End Sub)
     End Sub
 
@@ -32,10 +35,12 @@ Public Class ReportTests
         Run(Sub()
                 CheckLocalhost()
                 Choose(1, "DefaultCollection")
-                Dim headers = Opened(Of RenamingTool.reprotTfsProject)().ListView1.Groups.Cast(Of ListViewGroup)().Select(Function(g) g.Header).ToArray()
+                Dim report = Opened(Of RenamingTool.reprotTfsProject)()
+                Dim headers = report.ListView1.Groups.Cast(Of ListViewGroup)().Select(Function(g) g.Header).ToArray()
                 Assert.Equal(5, headers.Length)
                 Assert.Contains("[Alpha]\Readers", headers)
                 Assert.Equal(2, headers.Count(Function(h) h.EndsWith("\Project Administrators")))
+                Assert.Equal({"Read", "PendChange", "Checkin", "Label", "Merge"}, Permissions(report.ListView1, report.ListBox1, "[Alpha]\Contributors", " -    Carol Roy"))
             End Sub)
     End Sub
 
@@ -47,8 +52,13 @@ Public Class ReportTests
                 Dim tree = Opened(Of RenamingTool.ReportingTfsCollection)().TreeView1
                 Dim validUsers = tree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "[DefaultCollection]\Project Collection Valid Users")
                 Dim contributors = validUsers.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "[Alpha]\Contributors")
-                Assert.Equal({"Bob Tremblay", "TFSLAB\Developers"}, contributors.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).OrderBy(Function(t) t))
-                Assert.Equal("Alice Martin", tree.Nodes(0).Nodes(0).Text)
+                Assert.Equal({"[DefaultCollection]\Project Collection Valid Users"}, contributors.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                Dim alice = tree.Nodes(0).Nodes(0)
+                Assert.Equal("Alice Martin", alice.Text)
+                Dim groups = alice.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+                Assert.Equal(3, groups.Length)
+                Assert.Contains("[Alpha]\Project Administrators", groups)
+                Assert.Contains("[DefaultCollection]\Project Collection Administrators", groups)
             End Sub)
     End Sub
 

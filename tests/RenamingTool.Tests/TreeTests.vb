@@ -79,7 +79,7 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub RenameRefusesAnEmptyAForbiddenOrAnExistingName()
+    Public Sub RenameRefusesBadNamesAndShowsADatabaseFailure()
         Run(Sub()
                 CheckLocalhost()
                 Dim dialog = Rename("DefaultCollection", "Alpha", "")
@@ -89,7 +89,15 @@ Public Class TreeTests
                 Next
                 Assert.Equal({Text("Error_NoNewName")}.Concat(Enumerable.Repeat(Text("Error_RenamingProject"), 6)), Messages)
                 Assert.False(dialog.IsDisposed)
+                DataTierDown(dialog)
+                dialog.txtProjectNewName.Text = "Zeta"
+                dialog.btnSave.PerformClick()
+                Assert.Equal(8, Messages.Count)
+                Assert.True(Main.Enabled)
                 Assert.Equal(1, Scalar("Tfs_Configuration", "SELECT count(*) FROM [dbo].[tbl_CatalogResource] WHERE [DisplayName] = 'Alpha'"))
+                CheckLocalhost("2012", "localhost,1433")
+                Rename("DefaultCollection", "Alpha", "localhost,1433")
+                Assert.Equal({Text("Error_RenamingProject")}, Messages)
             End Sub)
     End Sub
 
@@ -97,6 +105,11 @@ Public Class TreeTests
     Public Sub ChangeDescriptionShowsInTheDetails()
         Run(Sub()
                 CheckLocalhost()
+                Choose(2, "DefaultCollection", "Alpha")
+                DataTierDown(Opened(Of RenamingTool.ChangeDescription)())
+                Opened(Of RenamingTool.ChangeDescription)().btnSave.PerformClick()
+                Assert.Single(Messages)
+                Assert.True(Main.Enabled)
                 Dim node = Choose(2, "DefaultCollection", "Alpha")
                 Dim dialog = Opened(Of RenamingTool.ChangeDescription)()
                 dialog.txtDescription.Text = "Alpha web site, second edition"

@@ -71,10 +71,15 @@ Module Ui
     End Sub
 
     ''' <summary>Starts with the stand-in server, chooses it and checks it, as a user does.</summary>
-    Sub CheckLocalhost(Optional ByVal version As String = "2012")
-        Start("localhost|localhost\TFS,1433|" & version)
+    Sub CheckLocalhost(Optional ByVal version As String = "2012", Optional ByVal dataTier As String = "localhost\TFS,1433")
+        Start("localhost|" & dataTier & "|" & version)
         Main.cmbServer.SelectedItem = "localhost"
         Main.btnCheckServer.PerformClick()
+    End Sub
+
+    ''' <summary>Points a form's data tier at a port where nothing listens, as when the data tier goes down after the check.</summary>
+    Sub DataTierDown(ByVal form As Form)
+        form.GetType().GetField("ServerData", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, "localhost\TFS,1")
     End Sub
 
     ''' <summary>Calls one of a form's private handlers, as its event does.</summary>

@@ -24,7 +24,7 @@ Public Class ChangeDescription
     ''' description.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        'Calls the function to change the description, and shows why it failed
+        'Calls the function to change the description, and shows its error if it fails
         Try
             changeDescription()
         Catch ex As Exception

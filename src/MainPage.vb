@@ -18,9 +18,9 @@ Public Class MainPage
     Private ProjectName As String
     Private NewName As String
     Private StartUp As Boolean = True
-    Private serverBool1, serverBool2 As Boolean
-    Private int As Integer = 0
-    Private int2 As Integer = 0
+    Private tfsServerChecked, dataServerChecked As Boolean
+    Private collectionIndex As Integer = 0
+    Private projectIndex As Integer = 0
     Dim maxCollection As Integer = 0
     Dim maxProject As Integer = 0
     Dim start As Boolean = False
@@ -33,7 +33,7 @@ Public Class MainPage
     Dim LocRM As New ResourceManager("RenamingTool.Resource", GetType(MainPage).Assembly)
 
     Private Sub txtServerName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtServerName.TextChanged
-        Me.serverBool1 = False
+        Me.tfsServerChecked = False
         TreeView1.Nodes.Clear()
     End Sub
 
@@ -80,16 +80,14 @@ Public Class MainPage
     ''' separator comes back whole.
     ''' </summary>
     Function splitingLast(ByVal change As String) As String
-        Dim chaine = change
         Dim Deli() = {"\"c}
         Dim tabSplit() As String
         Dim Deli2() = {"/"c}
         Dim tabSplit2() As String
         Dim newString As String
 
-        tabSplit = chaine.Split(Deli)
-        Dim chaine2 = change
-        tabSplit2 = chaine2.Split(Deli2)
+        tabSplit = change.Split(Deli)
+        tabSplit2 = change.Split(Deli2)
         If tabSplit.Length = 1 Then
             newString = tabSplit2(tabSplit2.Length - 1)
         Else
@@ -117,15 +115,15 @@ Public Class MainPage
                 cmd.Connection.Close()
             End Using
 
-            serverBool2 = True
+            dataServerChecked = True
         Catch ex As Exception
             MessageBox.Show(LocRM.GetString("Error_DatabaseServer"), "Alert", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            serverBool2 = False
+            dataServerChecked = False
         End Try
     End Sub
 
     Private Sub txtDataServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDataServer.TextChanged
-        serverBool2 = False
+        dataServerChecked = False
         TreeView1.Nodes.Clear()
     End Sub
 
@@ -135,10 +133,10 @@ Public Class MainPage
         CPNames.Clear()
         ' The tree is built only after checkdata has reached the configuration database; both
         ' TextChanged handlers clear this flag and the tree when a name changes.
-        If serverBool2 Then
+        If dataServerChecked Then
 
             Try
-                int = 0
+                collectionIndex = 0
                 ' The address is built from the server name alone, on port 8080 under /tfs; a
                 ' server on another port or path fails here and lands in the Catch.
                 tfsUri = New Uri("http://" & sArgs & ":8080/tfs")
@@ -147,33 +145,31 @@ Public Class MainPage
                 configurationServer = TfsConfigurationServerFactory.GetConfigurationServer(tfsUri)
                 collectionNodes = configurationServer.CatalogNode.QueryChildren(New Guid() {CatalogResourceTypes.ProjectCollection}, False, CatalogQueryOptions.None)
                 For Each collectionNode As CatalogNode In collectionNodes
-                    ' int2 starts again at 0 for each collection because project nodes are indexed
-                    ' within their own collection.
-                    int2 = 0
+                    ' projectIndex starts again at 0 for each collection because project nodes are
+                    ' indexed within their own collection.
+                    projectIndex = 0
                     ' convert the catalog node ID into a GUID
                     Dim collectionId As New Guid(collectionNode.Resource.Properties("InstanceID"))
 
                     ' retrieve the team project collection name
-                    Dim ProjCollection As New TfsTeamProjectCollection(tfsUri)
-
-                    ProjCollection = configurationServer.GetTeamProjectCollection(collectionId)
+                    Dim ProjCollection As TfsTeamProjectCollection = configurationServer.GetTeamProjectCollection(collectionId)
                     TreeView1.Nodes(0).Nodes.Add(ProjCollection.Name)
                     ' The node is added with the full collection name, then shows only its last
                     ' segment; the same short name goes into CPNames.
-                    TreeView1.Nodes(0).Nodes(int).Text = Me.splitingLast(ProjCollection.Name)
-                    TreeView1.Nodes(0).Nodes(int).Tag = "Collection"
-                    TreeView1.Nodes(0).Nodes(int).ImageIndex = 1
-                    TreeView1.Nodes(0).Nodes(int).SelectedImageIndex = 1
+                    TreeView1.Nodes(0).Nodes(collectionIndex).Text = Me.splitingLast(ProjCollection.Name)
+                    TreeView1.Nodes(0).Nodes(collectionIndex).Tag = "Collection"
+                    TreeView1.Nodes(0).Nodes(collectionIndex).ImageIndex = 1
+                    TreeView1.Nodes(0).Nodes(collectionIndex).SelectedImageIndex = 1
                     ' CPNames is one flat list: each collection's short name followed by the names
                     ' of its projects.
                     CPNames.Add(Me.splitingLast(ProjCollection.Name))
                     projectNodes = collectionNode.QueryChildren(New Guid() {CatalogResourceTypes.TeamProject}, False, CatalogQueryOptions.None)
                     For Each projectNode As CatalogNode In projectNodes
-                        TreeView1.Nodes(0).Nodes(int).Nodes.Add(projectNode.Resource.DisplayName)
-                        TreeView1.Nodes(0).Nodes(int).Nodes(int2).Tag = "Project"
-                        TreeView1.Nodes(0).Nodes(int).Nodes(int2).ForeColor = Color.Navy
-                        TreeView1.Nodes(0).Nodes(int).Nodes(int2).ImageIndex = 2
-                        TreeView1.Nodes(0).Nodes(int).Nodes(int2).SelectedImageIndex = 2
+                        TreeView1.Nodes(0).Nodes(collectionIndex).Nodes.Add(projectNode.Resource.DisplayName)
+                        TreeView1.Nodes(0).Nodes(collectionIndex).Nodes(projectIndex).Tag = "Project"
+                        TreeView1.Nodes(0).Nodes(collectionIndex).Nodes(projectIndex).ForeColor = Color.Navy
+                        TreeView1.Nodes(0).Nodes(collectionIndex).Nodes(projectIndex).ImageIndex = 2
+                        TreeView1.Nodes(0).Nodes(collectionIndex).Nodes(projectIndex).SelectedImageIndex = 2
                         CPNames.Add(projectNode.Resource.DisplayName)
                         ' Descript is sized only once per check, on the first project found;
                         ' btnCheckServer_Click sets start back to False so that a new check sizes
@@ -185,33 +181,28 @@ Public Class MainPage
                         ' Descript is indexed by collection position and project position, in the
                         ' same order the nodes are added, so getDescription can read a description
                         ' back from the selected node's Parent.Index and Index.
-                        Descript(int, int2) = projectNode.Resource.Description
-                        int2 = int2 + 1
+                        Descript(collectionIndex, projectIndex) = projectNode.Resource.Description
+                        projectIndex = projectIndex + 1
                     Next projectNode
 
-                    int += 1
+                    collectionIndex += 1
                 Next collectionNode
                 TreeView1.ExpandAll()
-                serverBool1 = True
+                tfsServerChecked = True
                 StartUp = False
             Catch ex As Exception
                 MessageBox.Show(LocRM.GetString("Error_TfsServer"), "Alert", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                serverBool1 = False
+                tfsServerChecked = False
             End Try
         End If
     End Sub
 
     Function getServerNameFromServer() As String
-        Dim chaine As String
-        chaine = TreeView1.SelectedNode.Text
-        Return chaine
+        Return TreeView1.SelectedNode.Text
     End Function
 
     Function getCollectionNameFromCollection() As String
-        Dim chaine As String
-        chaine = TreeView1.SelectedNode.Text
-        Return chaine
-
+        Return TreeView1.SelectedNode.Text
     End Function
 
     Function getServerNameFromCollection() As String
@@ -223,39 +214,27 @@ Public Class MainPage
     ''' collection and its grandparent the server.
     ''' </summary>
     Public Function getProjectName() As String
-        Dim chaine As String
-        chaine = TreeView1.SelectedNode.Text
-        Return chaine
+        Return TreeView1.SelectedNode.Text
     End Function
 
     Public Function getCollectionName() As String
-        Dim chaine As String
-        chaine = TreeView1.SelectedNode.Parent.Text
-        Return chaine
+        Return TreeView1.SelectedNode.Parent.Text
     End Function
 
     Public Function getServerName() As String
-        Dim chaine As String
-        chaine = TreeView1.SelectedNode.Parent.Parent.Text
-        Return chaine
+        Return TreeView1.SelectedNode.Parent.Parent.Text
     End Function
 
     Public Function getDataTierName() As String
-        Dim chaine As String
-        chaine = txtDataServer.Text
-        Return chaine
+        Return txtDataServer.Text
     End Function
 
     Function getSelection() As String
-        Dim chaine As String
-        chaine = Nselection
-        Return chaine
+        Return Nselection
     End Function
 
     Function getVersion() As String
-        Dim chaine As String
-        chaine = Version
-        Return chaine
+        Return Version
     End Function
 
     Function getAllNames() As ArrayList
@@ -268,11 +247,8 @@ Public Class MainPage
     End Function
 
     Function getDescription() As String
-        Dim retour As String
         ' Valid only for a project node, since the indexes are collection and project positions.
-        retour = Descript(TreeView1.SelectedNode.Parent.Index, TreeView1.SelectedNode.Index)
-        Dim chaine As String = retour
-        Return chaine
+        Return Descript(TreeView1.SelectedNode.Parent.Index, TreeView1.SelectedNode.Index)
     End Function
 
     Private Sub menuChoice(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -76,8 +76,7 @@ Public Class ServerRepTfsProjects
             Try
                 teamProjectCollectionGroup = collectionNode.Resource.DisplayName
                 Dim tpcId As New Guid(collectionNode.Resource.Properties("InstanceID"))
-                Dim teamProjectCollection As New TfsTeamProjectCollection(tfsUri)
-                teamProjectCollection = configurationServer.GetTeamProjectCollection(tpcId)
+                Dim teamProjectCollection As TfsTeamProjectCollection = configurationServer.GetTeamProjectCollection(tpcId)
                 teamProjectCollectionGroup = teamProjectCollection.Name
                 Dim TCP As TfsTeamProjectCollection
                 ' The collection URL is rebuilt from the last segment of the collection name under

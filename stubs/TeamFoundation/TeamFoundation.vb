@@ -54,7 +54,7 @@ Namespace Microsoft.TeamFoundation.Client
     Public Class TfsTeamProjectCollection
         Private ReadOnly address As String
 
-        Public Sub New(ByVal uri As Uri)
+        Friend Sub New(ByVal uri As Uri)
             address = uri.AbsoluteUri.TrimEnd("/"c)
         End Sub
 

@@ -76,28 +76,28 @@ Public Class ReportingTfsCollection
 
         For Each group As TeamFoundationIdentity In appGroups
 
-            TreeView1.Nodes.Add(group.DisplayName.ToString)
+            TreeView1.Nodes.Add(group.DisplayName)
             ' Nodes are only ever appended, so the node just added sits at index count. Each
             ' counter must advance exactly once per added node, or later lookups hit the wrong
             ' node.
-            TreeView1.Nodes(count).Text = group.DisplayName.ToString
+            TreeView1.Nodes(count).Text = group.DisplayName
 
             ' expand the defaultFirstGroup
-            Dim defaultFirstGroupName As String = group.DisplayName.ToString
+            Dim defaultFirstGroupName As String = group.DisplayName
 
-            Dim defaultFirstGroupId As TeamFoundationIdentity = sec.ReadIdentity( _
+            Dim defaultFirstGroup As TeamFoundationIdentity = sec.ReadIdentity( _
                 IdentitySearchFactor.AccountName, defaultFirstGroupName, _
                MembershipQuery.Direct, ReadIdentityOptions.ExtendedProperties)
 
-            Dim groupMembers As TeamFoundationIdentity() = sec.ReadIdentities(defaultFirstGroupId.Members, _
+            Dim groupMembers As TeamFoundationIdentity() = sec.ReadIdentities(defaultFirstGroup.Members, _
                 MembershipQuery.Direct, ReadIdentityOptions.ExtendedProperties)
 
             ' Child indices restart at zero under each new parent node.
             count2 = 0
             For Each member As TeamFoundationIdentity In groupMembers
 
-                TreeView1.Nodes(count).Nodes.Add(member.DisplayName.ToString)
-                TreeView1.Nodes(count).Nodes(count2).Text = member.DisplayName.ToString
+                TreeView1.Nodes(count).Nodes.Add(member.DisplayName)
+                TreeView1.Nodes(count).Nodes(count2).Text = member.DisplayName
 
                 Dim newGroups As TeamFoundationIdentity() = sec.ReadIdentities(member.MemberOf, _
                     MembershipQuery.Expanded, ReadIdentityOptions.ExtendedProperties)
@@ -106,11 +106,8 @@ Public Class ReportingTfsCollection
                 count3 = 0
                 For Each newGroup As TeamFoundationIdentity In newGroups
 
-                    TreeView1.Nodes(count).Nodes(count2).Nodes.Add(newGroup.DisplayName.ToString)
-                    TreeView1.Nodes(count).Nodes(count2).Nodes(count3).Text = newGroup.DisplayName.ToString
-
-                    Dim newMember As TeamFoundationIdentity() = sec.ReadIdentities(member.Members, _
-                        MembershipQuery.Expanded, ReadIdentityOptions.ExtendedProperties)
+                    TreeView1.Nodes(count).Nodes(count2).Nodes.Add(newGroup.DisplayName)
+                    TreeView1.Nodes(count).Nodes(count2).Nodes(count3).Text = newGroup.DisplayName
 
                     count3 = count3 + 1
 

@@ -78,14 +78,14 @@ Public Class ServerRepTfsProjects
                 Dim tpcId As New Guid(collectionNode.Resource.Properties("InstanceID"))
                 Dim teamProjectCollection As TfsTeamProjectCollection = configurationServer.GetTeamProjectCollection(tpcId)
                 teamProjectCollectionGroup = teamProjectCollection.Name
-                Dim TCP As TfsTeamProjectCollection
+                Dim tpc As TfsTeamProjectCollection
                 ' The collection URL is rebuilt from the last segment of the collection name under
                 ' the same server and port as tfsUri.
-                TCP = TfsTeamProjectCollectionFactory.GetTeamProjectCollection(New Uri("http://" + serverName + ":8080/tfs/" + splitingLast(teamProjectCollection.Name)))
+                tpc = TfsTeamProjectCollectionFactory.GetTeamProjectCollection(New Uri("http://" + serverName + ":8080/tfs/" + splitingLast(teamProjectCollection.Name)))
 
-                TCP.EnsureAuthenticated()
-                sec = TCP.GetService(Of IIdentityManagementService)()
-                vcs = TCP.GetService(Of VersionControlServer)()
+                tpc.EnsureAuthenticated()
+                sec = tpc.GetService(Of IIdentityManagementService)()
+                vcs = tpc.GetService(Of VersionControlServer)()
                 Dim allprojects() As TeamProject = vcs.GetAllTeamProjects(False)
                 For Each project As TeamProject In allprojects
                     ' Me.project, sec, vcs and teamProjectCollectionGroup are copied into each
@@ -111,14 +111,13 @@ Public Class ServerRepTfsProjects
         For Each appGroup As TeamFoundationIdentity In appGroups
             Dim group As New ListViewGroup
             Dim groupName As String
-            groupName = appGroup.DisplayName.ToString()
+            groupName = appGroup.DisplayName
             group.HeaderAlignment = HorizontalAlignment.Left
             group.Header = groupName
             ListView1.Groups.Add(group)
 
 
-            Dim strName As String = appGroup.DisplayName.ToString()
-            Me.groupMembers = sec.ReadIdentity(IdentitySearchFactor.AccountName, strName, MembershipQuery.Direct, ReadIdentityOptions.ExtendedProperties)
+            Me.groupMembers = sec.ReadIdentity(IdentitySearchFactor.AccountName, groupName, MembershipQuery.Direct, ReadIdentityOptions.ExtendedProperties)
             Me.nodeMembers = sec.ReadIdentities(Me.groupMembers.Members, MembershipQuery.Expanded, ReadIdentityOptions.ExtendedProperties)
             For Each nodeMember As TeamFoundationIdentity In nodeMembers
                 Dim itm As New ListViewItem()
@@ -146,7 +145,7 @@ Public Class ServerRepTfsProjects
                 ListView1.Items.Add(itm)
                 t.Rows.Add(newRow)
                 ' Must follow ListView1.Items.Add so this entry's key equals the item's index.
-                Addpermission(nodeMember.DisplayName.ToString())
+                Addpermission(nodeMember.DisplayName)
                 If nodeMember.IsContainer Then
                     Dim groupMembers As TeamFoundationIdentity()
                     groupMembers = sec.ReadIdentities(nodeMember.Members, MembershipQuery.Expanded, ReadIdentityOptions.ExtendedProperties)
@@ -167,7 +166,7 @@ Public Class ServerRepTfsProjects
                         newRow2("Group") = group.ToString()
                         t.Rows.Add(newRow2)
                         ' Same pairing as above: one Addpermission per nested item added.
-                        Addpermission(groupMember.DisplayName.ToString())
+                        Addpermission(groupMember.DisplayName)
                     Next groupMember
                 End If
             Next nodeMember
@@ -176,7 +175,6 @@ Public Class ServerRepTfsProjects
 
     End Sub
     Private Function NUserName(ByVal name As String) As String
-        Dim _name As String = name
         Dim cmd As SqlClient.SqlCommand
         Dim cnct As SqlClient.SqlConnection
         ' Needs a current selection, and reads the database name from the selected entry's
@@ -187,7 +185,7 @@ Public Class ServerRepTfsProjects
         cnct = New SqlClient.SqlConnection(ConnectionString)
         Using cnct
             cmd = New SqlClient.SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
-            cmd.Parameters.AddWithValue("@DisplayPart", If(_name, String.Empty))
+            cmd.Parameters.AddWithValue("@DisplayPart", If(name, String.Empty))
             cmd.Connection = cnct
             cnct.Open()
             ' Convert.ToString turns a missing row into an empty string, so an unknown display name
@@ -211,14 +209,14 @@ Public Class ServerRepTfsProjects
             ' The selected item's index is used directly as the key into UserPermissions, which
             ' holds only while every ListView item gets exactly one Addpermission call, in the
             ' same order.
-            Dim tfsObj As Permissions = UserPermissions.Item(CInt(ListView1.SelectedItems.Item(0).Index.ToString()))
+            Dim tfsObj As Permissions = UserPermissions.Item(ListView1.SelectedItems.Item(0).Index)
 
             Dim username As String = NUserName(tfsObj.Name)
             Dim effectivePermissions() As String = tfsObj.vcs.GetEffectivePermissions(username, tfsObj.project.ServerItem)
             Dim itemSecurities() As ItemSecurity = tfsObj.vcs.GetPermissions(New String() {project.ServerItem}, RecursionType.Full)
             For Each perm As String In effectivePermissions
 
-                ListBox1.Items.Add(perm.ToString())
+                ListBox1.Items.Add(perm)
             Next perm
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -229,7 +227,6 @@ Public Class ServerRepTfsProjects
     ''' "Srv\Coll" gives "Coll" and "a/b/Coll" gives "Coll"; a string with neither comes back whole.
     ''' </summary>
     Function splitingLast(ByVal change As String) As String
-        Dim s As String = change
         Dim words As String() = change.Split(New Char() {"\"c})
         Dim words2 As String() = change.Split(New Char() {"/"c})
         Dim cur As String
@@ -262,16 +259,16 @@ Public Class ServerRepTfsProjects
     End Sub
   
     Private Sub ButtonPrintListView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPrintListView.Click
-        Dim Report As New CrystalViewer
-        Report.Show()
+        Dim viewer As New CrystalViewer
+        viewer.Show()
         Dim myReportSrc As New CrystalReport1
         ' ds holds both the member rows in DataTable1 and the heading row in Report_Info, which
         ' are filled during load.
         myReportSrc.SetDataSource(ds)
-        Report.CrystalReportViewer1.ReportSource = myReportSrc
-        Report.CrystalReportViewer1.Zoom(2)
-        Report.CrystalReportViewer1.Refresh()
-        Report = Nothing
+        viewer.CrystalReportViewer1.ReportSource = myReportSrc
+        viewer.CrystalReportViewer1.Zoom(2)
+        viewer.CrystalReportViewer1.Refresh()
+        viewer = Nothing
     End Sub
 End Class
 ''' <summary>

@@ -134,13 +134,12 @@ Public Class reprotTfsProject
         Dim it As ListViewItem
 
         For Each appGroup In appGroups
-            Dim LV As New ListViewGroup
+            Dim group As New ListViewGroup
 
-            Dim groupDN As String = appGroup.DisplayName.ToString
-            LV.HeaderAlignment = HorizontalAlignment.Left
-            LV.Header = groupDN
-            ListView1.Groups.Add(LV)
-            Dim groupName As String = appGroup.DisplayName.ToString
+            Dim groupName As String = appGroup.DisplayName
+            group.HeaderAlignment = HorizontalAlignment.Left
+            group.Header = groupName
+            ListView1.Groups.Add(group)
             ' Direct membership lists only first-level members; nested groups are expanded below.
             groupMembers = sec.ReadIdentity(IdentitySearchFactor.AccountName, groupName, MembershipQuery.Direct, ReadIdentityOptions.None)
             nodeMembers = sec.ReadIdentities(groupMembers.Members, MembershipQuery.Direct, ReadIdentityOptions.ExtendedProperties)
@@ -149,7 +148,7 @@ Public Class reprotTfsProject
                 Dim row As DataRow = t.NewRow
                 row.Item("Name") = member.DisplayName
                 it.Text = member.DisplayName
-                it.Group = LV
+                it.Group = group
                 it.Tag = project
                 ' Image 0 is the group icon and image 1 the group-user icon, per the ImageList
                 ' keys.
@@ -161,11 +160,11 @@ Public Class reprotTfsProject
                     row.Item("Type") = "Group"
                     ' ListViewGroup.ToString returns its Header, so the Group column holds the
                     ' group's display name.
-                    row.Item("Group") = LV.ToString
+                    row.Item("Group") = group.ToString
                 Else
                     it.SubItems.Add("User")
                     row.Item("Type") = "User"
-                    row.Item("Group") = LV.ToString
+                    row.Item("Group") = group.ToString
                 End If
                 ListView1.Items.Add(it)
                 ' Every list item gets a matching row in t, so the printed report mirrors the
@@ -179,7 +178,7 @@ Public Class reprotTfsProject
                         Dim iu As ListViewItem = New ListViewItem
                         iu.Text = " -    " + nodeGM.DisplayName
                         iu.BackColor = System.Drawing.Color.AliceBlue
-                        iu.Group = LV
+                        iu.Group = group
                         iu.Tag = project
                         iu.SubItems.Add("Group User")
                         iu.ImageIndex = 1
@@ -187,7 +186,7 @@ Public Class reprotTfsProject
                         Dim rowg As DataRow = t.NewRow
                         rowg.Item("Name") = " -    " + nodeGM.DisplayName
                         rowg.Item("Type") = "Group User"
-                        rowg.Item("Group") = LV.ToString
+                        rowg.Item("Group") = group.ToString
                         t.Rows.Add(rowg)
                     Next
                 End If
@@ -199,7 +198,6 @@ Public Class reprotTfsProject
     End Sub
 
     Private Function NUserName(ByVal name As String) As String
-        Dim umame As String = name
         ' The database is named after the collection: collection "DefaultCollection" gives catalog
         ' "Tfs_DefaultCollection", opened with the current Windows account.
         Dim strConnString As String = "Data Source=" + ServerData + ";Initial Catalog=Tfs_" + ProjectCollection + ";Integrated Security=True"
@@ -207,7 +205,7 @@ Public Class reprotTfsProject
             Dim sqlcomm As New SqlCommand("SELECT [NamePart] FROM [dbo].[Constants] where [DisplayPart] = @DisplayPart")
             ' A Nothing value would leave the parameter unsupplied, so an empty string is sent
             ' instead; it simply matches no row.
-            sqlcomm.Parameters.AddWithValue("@DisplayPart", If(umame, String.Empty))
+            sqlcomm.Parameters.AddWithValue("@DisplayPart", If(name, String.Empty))
             sqlcomm.Connection = sqlconn
             sqlconn.Open()
             ' When no row matches, the scalar is Nothing and Convert.ToString turns it into an empty
@@ -245,7 +243,7 @@ Public Class reprotTfsProject
                 Dim permissions As String() = vcs.GetEffectivePermissions(uname, project.ServerItem)
                 list = vcs.GetPermissions(New String() {project.ServerItem}, RecursionType.Full)
                 For Each per As String In permissions
-                    ListBox1.Items.Add(per.ToString)
+                    ListBox1.Items.Add(per)
 
                 Next
             End If

@@ -50,7 +50,7 @@ Public Class ChangeProject
         Dim serverParts() As String
         If txtProjectNewName.Text.Length <> 0 Then
             Dim name As Object
-            Dim strLen As String
+            Dim strChar As String
             For Each name In AllName
                 If txtProjectNewName.Text.ToUpper() = name.ToString.ToUpper Then
                     If projectName.ToUpper() <> txtProjectNewName.Text.ToUpper Then
@@ -67,54 +67,54 @@ Public Class ChangeProject
             End If
 
             For i As Integer = 0 To txtProjectNewName.Text.Length - 1
-                strLen = txtProjectNewName.Text.Substring(i, 1)
-                If strLen = "/" Then
+                strChar = txtProjectNewName.Text.Substring(i, 1)
+                If strChar = "/" Then
                     checkBoo = True
-                ElseIf strLen = ":" Then
+                ElseIf strChar = ":" Then
                     checkBoo = True
-                ElseIf strLen = "\" Then
+                ElseIf strChar = "\" Then
                     checkBoo = True
-                ElseIf strLen = "~" Then
+                ElseIf strChar = "~" Then
                     checkBoo = True
-                ElseIf strLen = "&" Then
+                ElseIf strChar = "&" Then
                     checkBoo = True
-                ElseIf strLen = "%" Then
+                ElseIf strChar = "%" Then
                     checkBoo = True
-                ElseIf strLen = ";" Then
+                ElseIf strChar = ";" Then
                     checkBoo = True
-                ElseIf strLen = "@" Then
+                ElseIf strChar = "@" Then
                     checkBoo = True
-                ElseIf strLen = "'" Then
+                ElseIf strChar = "'" Then
                     checkBoo = True
-                ElseIf strLen = """" Then
+                ElseIf strChar = """" Then
                     checkBoo = True
-                ElseIf strLen = "?" Then
+                ElseIf strChar = "?" Then
                     checkBoo = True
-                ElseIf strLen = "<" Then
+                ElseIf strChar = "<" Then
                     checkBoo = True
-                ElseIf strLen = ">" Then
+                ElseIf strChar = ">" Then
                     checkBoo = True
-                ElseIf strLen = "|" Then
+                ElseIf strChar = "|" Then
                     checkBoo = True
-                ElseIf strLen = "#" Then
+                ElseIf strChar = "#" Then
                     checkBoo = True
-                ElseIf strLen = "$" Then
+                ElseIf strChar = "$" Then
                     checkBoo = True
-                ElseIf strLen = "*" Then
+                ElseIf strChar = "*" Then
                     checkBoo = True
-                ElseIf strLen = "}" Then
+                ElseIf strChar = "}" Then
                     checkBoo = True
-                ElseIf strLen = "{" Then
+                ElseIf strChar = "{" Then
                     checkBoo = True
-                ElseIf strLen = "," Then
+                ElseIf strChar = "," Then
                     checkBoo = True
-                ElseIf strLen = "+" Then
+                ElseIf strChar = "+" Then
                     checkBoo = True
-                ElseIf strLen = "=" Then
+                ElseIf strChar = "=" Then
                     checkBoo = True
-                ElseIf strLen = "[" Then
+                ElseIf strChar = "[" Then
                     checkBoo = True
-                ElseIf strLen = "]" Then
+                ElseIf strChar = "]" Then
                     checkBoo = True
                 End If
                 If txtProjectNewName.Text.Substring(0, 1) = "_" Then

@@ -37,8 +37,8 @@ Public Class addForm
             My.Computer.FileSystem.WriteAllText("servers.txt", messages, False)
 
             'Write in File
-            For Each Version As String In MainPage.Server.Keys
-                messages = MainPage.Server(Version).TfsServer & "|" & MainPage.Server(Version).TfsData & "|" & MainPage.Server(Version).TfsVersion & vbNewLine
+            For Each key As String In MainPage.Server.Keys
+                messages = MainPage.Server(key).TfsServer & "|" & MainPage.Server(key).TfsData & "|" & MainPage.Server(key).TfsVersion & vbNewLine
                 ' The first entry overwrites and later entries append, one line each as
                 ' TfsServer|TfsData|TfsVersion, for example "srv1|db1|2012".
                 If I = 0 Then
@@ -140,12 +140,12 @@ Public Class addForm
         ' lists.
         MainPage.cmbServer.Items.Clear()
         ListBox2.SelectedItem = False
-        For Each version As String In MainPage.Server.Keys
+        For Each key As String In MainPage.Server.Keys
             ' The list shows TfsServer, which is used as the dictionary key when an item is
             ' selected. addServer keeps key and TfsServer equal.
-            ListBox1.Items.Add(MainPage.Server(version).TfsServer)
-            ListBox2.Items.Add(MainPage.Server(version).TfsServer)
-            MainPage.cmbServer.Items.Add(MainPage.Server(version).TfsServer)
+            ListBox1.Items.Add(MainPage.Server(key).TfsServer)
+            ListBox2.Items.Add(MainPage.Server(key).TfsServer)
+            MainPage.cmbServer.Items.Add(MainPage.Server(key).TfsServer)
         Next
     End Sub
 
